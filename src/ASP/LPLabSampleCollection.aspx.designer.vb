@@ -3,6 +3,7 @@ Namespace ASP
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class lp_lplabsamplecollection_aspx
         Inherits Global.LP_LPLabSampleCollection
+        Implements System.Web.SessionState.IRequiresSessionState
 
         Private Shared __initialized As Boolean
 
