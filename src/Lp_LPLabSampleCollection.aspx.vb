@@ -635,7 +635,7 @@ Public Class LP_LPLabSampleCollection
 
         strLabGrouping = vobjLabxv.GroupwiseView
 
-        Flag = Configuration.ConfigurationManager.AppSettings("LabResultBarcodeBasedonSample")
+        Flag = System.Configuration.ConfigurationManager.AppSettings("LabResultBarcodeBasedonSample")
         If IsNothing(Flag) Then
             Flag = 0
         End If
@@ -757,7 +757,6 @@ Public Class LP_LPLabSampleCollection
                 Dim dv As New DataView(dtData)
 
                 For Each s As Dictionary(Of String, String) In SubData
-                    Dim scd As New SampleCollectionPrintDto
                     Dim ptData As DataTable = dv.ToTable(True, "PT_NO", "PTC_NAME", "BMD_DATE", "PTN_YEARAGE", "PTN_MONTHAGE", "PTN_DAYAGE", "PTC_SEX", "BMC_SLNO", "BM_NO", "BMC_CACR", "Prefix", "BMC_IPOP", "PGC_ALIAS", "SMC_DATE", "PDC_BARCODECHAR", "DOC_NAME", "PTC_SERVNO").Select("[BMC_SLNO]='" + s("BmcSlno").ToString.Trim + "'").CopyToDataTable()
 
                     Dim mainAlias As DataTable = dv.ToTable(True, "SM_CODE")
@@ -829,6 +828,7 @@ Public Class LP_LPLabSampleCollection
                     End If
 
                     For Each dr As DataRow In mainAlias.Rows
+                        Dim scd As New SampleCollectionPrintDto
                         Dim centerAlias As String = ""
                         For Each item As DataRow In dtData.Select("[SM_CODE]='" & dr("SM_CODE") & "'")
                             centerAlias = centerAlias & item("MAINALIAS") & ","
