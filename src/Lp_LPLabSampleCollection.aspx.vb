@@ -201,8 +201,8 @@ Public Class LP_LPLabSampleCollection
                 Else
                     btnTempButton.Disabled = True
                     btndel.Visible = True
-                    btndel.Style.Remove("display")
-                    btnbarCode.Style.Remove("display")
+                    btndel.Style("display") = "inline-block"
+                    btnbarCode.Style("display") = "inline-block"
                 End If
             End If
             slno = 0
@@ -504,8 +504,8 @@ Public Class LP_LPLabSampleCollection
         tbdybarcode.InnerHtml = String.Empty
         Dim tbdata As String = ""
         If Not IsNothing(dtPtDetl) AndAlso dtPtDetl.Rows.Count > 0 Then
-            btndel.Style.Remove("display")
-            btnbarCode.Style.Remove("display")
+            btndel.Style("display") = "inline-block"
+            btnbarCode.Style("display") = "inline-block"
             Dim slno As Int32 = 0
             For Each Dr As DataRow In New DataView(dtPtDetl).ToTable(True, "SMC_SLNO", "PR_SLNO", "SAMPLE").Rows
                 tbdata = tbdata + "<tr><td><input type='text' id='txtsampleNo_" & slno & "' value='" & Dr.Item("SMC_SLNO") & "' style='border: none;width: 80%;' /> </td><td><input type='text' id='txtprintqty_" & slno & "'style='width: 25%;' value='1' /></td><td><input type='hidden' id='hidbmcslno_" & slno & "'style='width: 25%;' value='" & Dr.Item("PR_SLNO") & "' /></td><td><input type='hidden' id='hidSampleType_" & slno & "'style='width: 25%;' value='" & Dr.Item("SAMPLE") & "' /></td></tr>"
