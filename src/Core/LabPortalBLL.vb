@@ -70,7 +70,7 @@ Namespace Cylaza.Mediware.CAS.Core
                 "s.smc_tscpdcode, s.prn_itemslno, s.smc_dispatched " &
                 "FROM sample_collection s JOIN procedure_master m ON m.pd_code = s.pd_code JOIN sample_type st ON st.sm_code = m.sm_code " &
                 "LEFT JOIN sub_test t ON t.pd_code = s.pd_code AND t.tsc_pdcodesub = s.smc_tscpdcode " &
-                "WHERE s.pr_slno::text = ANY(@p0) ORDER BY s.pr_slno, s.smc_slno, s.prn_itemslno", QuotedList(prSlNos))
+                "WHERE s.pr_slno::text = ANY(@p0) ORDER BY s.pr_slno, s.smc_slno, s.prn_itemslno", New Object() {QuotedList(prSlNos)})
         End Function
 
         ''' <summary>What the labels of a request print: a row per line that has a sample number.</summary>
