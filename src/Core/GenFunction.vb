@@ -43,10 +43,10 @@ Namespace Cylaza.Mediware.CAS.Core
             Return value.ToString(format, System.Globalization.CultureInfo.InvariantCulture)
         End Function
 
-        ''' <summary>Appends the time, message and exception to the log file (appSetting LogFolder); never throws.</summary>
+        ''' <summary>Appends the time, message and exception to the log file (appSetting LogFolder, under the application's folder); never throws.</summary>
         Public Sub AddToLogFile(ByVal message As String, ByVal ex As Exception, ByVal source As String, ByVal detail As String)
             Try
-                Dim folder As String = Hosting.HostingEnvironment.MapPath(System.Configuration.ConfigurationManager.AppSettings("LogFolder"))
+                Dim folder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, System.Configuration.ConfigurationManager.AppSettings("LogFolder"))
                 IO.Directory.CreateDirectory(folder)
                 IO.File.AppendAllText(IO.Path.Combine(folder, "LabPortal.log"),
                     Date.Now.ToString("yyyy-MM-dd HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & " " & message & " " & source & " " & detail & vbLf & If(ex Is Nothing, "", ex.ToString & vbLf))
