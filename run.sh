@@ -12,6 +12,8 @@ PORT=${PORT:-8080}
 FCGI_PORT=${FCGI_PORT:-9000}
 DBPORT=$(sed -n 's/.*Port=\([0-9]*\).*/\1/p' src/web.config)
 PGBIN=$(ls -d /usr/lib/postgresql/*/bin | sort -V | tail -1)
+# the project's own cluster, where the postgres user can reach it whatever folder the checkout is in
+PGDATA=/var/lib/postgresql/labportal-$(echo "$ROOT" | md5sum | cut -c1-8)
 export MONO_IOMAP=all
 
 build() {
@@ -22,12 +24,12 @@ build() {
 
 start_db() {
     local new=
-    if [ ! -s "$RUN/pg/PG_VERSION" ]; then
-        install -d -o postgres -g postgres "$RUN/pg"
-        runuser -u postgres -- "$PGBIN/initdb" -D "$RUN/pg" -A trust -U postgres >/dev/null
+    if [ ! -s "$PGDATA/PG_VERSION" ]; then
+        install -d -o postgres -g postgres "$PGDATA"
+        runuser -u postgres -- "$PGBIN/initdb" -D "$PGDATA" -A trust -U postgres >/dev/null
         new=1
     fi
-    runuser -u postgres -- "$PGBIN/pg_ctl" -D "$RUN/pg" -l "$RUN/pg/server.log" -w \
+    runuser -u postgres -- "$PGBIN/pg_ctl" -D "$PGDATA" -l "$PGDATA/server.log" -w \
         -o "-p $DBPORT -k /tmp -c listen_addresses=127.0.0.1" start >/dev/null
     if [ -n "$new" ]; then
         runuser -u postgres -- psql -q -h 127.0.0.1 -p "$DBPORT" -c "CREATE DATABASE labportal"
@@ -45,6 +47,7 @@ error_log $RUN/nginx/error.log;
 events {}
 http {
     access_log off;
+    client_body_buffer_size 1m;
     client_body_temp_path $RUN/nginx;
     fastcgi_temp_path $RUN/nginx;
     server {
@@ -80,7 +83,7 @@ stop() {
     [ -s "$RUN/nginx.pid" ] && kill "$(cat "$RUN/nginx.pid")" 2>/dev/null || true
     [ -s "$RUN/fastcgi.pid" ] && kill "$(cat "$RUN/fastcgi.pid")" 2>/dev/null || true
     rm -f "$RUN/fastcgi.pid"
-    [ -s "$RUN/pg/postmaster.pid" ] && runuser -u postgres -- "$PGBIN/pg_ctl" -D "$RUN/pg" -m fast stop >/dev/null || true
+    [ -s "$PGDATA/postmaster.pid" ] && runuser -u postgres -- "$PGBIN/pg_ctl" -D "$PGDATA" -m fast stop >/dev/null || true
 }
 
 case "${1:-}" in
