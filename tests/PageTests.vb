@@ -18,6 +18,15 @@ Public Class PageTests
         site.PostBack(fields)
     End Sub
 
+    ''' <summary>Presses Show with the given boxes (name, value, name, value, ...) filled in.</summary>
+    Private Sub Show(ByVal ParamArray boxesAndValues() As String)
+        Dim fields As New Dictionary(Of String, String) From {{"__EVENTTARGET", Prefix & "btnshow"}}
+        For i = 0 To boxesAndValues.Length - 1 Step 2
+            fields(Prefix & boxesAndValues(i)) = boxesAndValues(i + 1)
+        Next
+        site.PostBack(fields)
+    End Sub
+
     <Fact>
     Public Sub Job1_OpenScreen_SendsToSignInThenListsTodaysRequests()
         Dim r = NewRequest(rh, ho)
@@ -41,21 +50,18 @@ Public Class PageTests
     Public Sub Job2_Search_ByEachFilter_AndRefusesFromAfterTo()
         Dim a = NewRequest(rh, ho, "Anne Smith"), b = NewRequest(rh, ho, "Bob O'Neil")
         SignedIn()
-        Dim search = Sub(box As String, value As String)
-                         site.PostBack(New Dictionary(Of String, String) From {{Prefix & box, value}, {"__EVENTTARGET", Prefix & "btnshow"}})
-                     End Sub
-        search("txtID", " " & a.PtNo.ToLower & " ")
+        Show("txtID", " " & a.PtNo.ToLower & " ")
         Assert.Equal(1, site.RequestBoxes.Count)
         Assert.Contains(a.PtNo, site.Html)
         Assert.Matches("txtID""[^>]*value=""" & a.PtNo & """", site.Html)
         For Each criterion In {New KeyValuePair(Of String, String)("txtPatName", "o'neil"), New KeyValuePair(Of String, String)("txtmobileno", b.Mobile.Substring(2, 5)), New KeyValuePair(Of String, String)("txtrefclinicmrnno", b.Clinic)}
             site.Open()
-            search(criterion.Key, criterion.Value)
+            Show(criterion.Key, criterion.Value)
             Assert.Equal(1, site.RequestBoxes.Count)
             Assert.Contains(b.PtNo, site.Html)
         Next
         site.Open()
-        site.PostBack(New Dictionary(Of String, String) From {{Prefix & "txtFdate", "02/01/2026"}, {Prefix & "txtTdate", "01/01/2026"}, {"__EVENTTARGET", Prefix & "btnshow"}})
+        Show("txtFdate", "02/01/2026", "txtTdate", "01/01/2026")
         Assert.Contains("ShowError('Warning','From date should not be greater than To date')", site.Html)
         Assert.Matches("txtFdate""[^>]*value=""" & Date.Now.ToString("dd/MM/yyyy", Globalization.CultureInfo.InvariantCulture), site.Html)
     End Sub
@@ -67,13 +73,13 @@ Public Class PageTests
         Assert.True(bll.GenerateMutliSampleNumber(done.Lines(1, 2, 3, 4)))
         Assert.True(bll.GenerateMutliSampleNumber(partly.Lines(4)))
         SignedIn()
-        Dim show = Function(status As String)
-                       site.PostBack(New Dictionary(Of String, String) From {{Prefix & "hidverification", status}, {"__EVENTTARGET", Prefix & "btnshow"}})
-                       Return {done, partly, none}.Where(Function(r) site.Html.Contains(r.PtNo)).ToArray
-                   End Function
-        Assert.Equal({partly, none}, show("Partial"))
-        Assert.Equal({done}, show("Generated"))
-        Assert.Equal({done, partly, none}, show("All"))
+        Dim listed = Function(status As String)
+                         Show("hidverification", status)
+                         Return {done, partly, none}.Where(Function(r) site.Html.Contains(r.PtNo)).ToArray
+                     End Function
+        Assert.Equal({partly, none}, listed("Partial"))
+        Assert.Equal({done}, listed("Generated"))
+        Assert.Equal({done, partly, none}, listed("All"))
     End Sub
 
     <Fact>
