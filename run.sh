@@ -64,7 +64,7 @@ http {
 CONF
     nginx -c "$RUN/nginx.conf"
     for _ in $(seq 1 120); do
-        curl -s -o /dev/null "http://127.0.0.1:$PORT/SignIn.aspx" && return 0
+        curl -sf -o /dev/null "http://127.0.0.1:$PORT/SignIn.aspx" && return 0
         sleep 1
     done
     echo "the web host did not answer; see $RUN/fastcgi.log" >&2

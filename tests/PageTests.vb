@@ -123,8 +123,9 @@ Public Class PageTests
                     New Dictionary(Of String, String) From {{"SampleNo", urine}, {"PrintQty", "1"}, {"BmcSl", r.PrSlno.ToString}, {"BmcSlno", r.PrSlno.ToString}, {"sampletype", "Urine"}}}
         SignedIn()
         Dim labels = site.PageMethod("BarCodePrint", New With {.SubData = rows})
-        Assert.Equal(2, Regex.Matches(labels, "^" & blood & " ", RegexOptions.Multiline).Count)
-        Assert.Equal(1, Regex.Matches(labels, "^" & urine & " ", RegexOptions.Multiline).Count)
+        ' each label's first line ends with the sample type the page handed in
+        Assert.Equal(2, Regex.Matches(labels, "^" & blood & "  \S+  Blood$", RegexOptions.Multiline).Count)
+        Assert.Equal(1, Regex.Matches(labels, "^" & urine & "  \S+  Urine$", RegexOptions.Multiline).Count)
         Assert.Contains(r.PtNo & "  Mr.John O'Brien", labels)
         Assert.Contains("46Y / Male  OP Cash  B-77", labels)
         Assert.Equal(3, CInt(Sql("SELECT sum(copies) FROM barcode_print WHERE pr_slno = @p0", r.PrSlno.ToString)))

@@ -93,7 +93,7 @@ Namespace Cylaza.Mediware.CAS.Core
             Using cn = Db.Open(), tx = cn.BeginTransaction()
                 For Each l As SampleCollectionPrintDto In labels
                     Dim label As String = String.Join(vbLf, {
-                        l.SampleNo & "  " & l.SampleChar,
+                        l.SampleNo & "  " & l.SampleChar & If(String.IsNullOrEmpty(l.SampleType), "", "  " & l.SampleType),
                         l.Ptno & "  " & l.Ptname,
                         l.Age & " / " & l.Gender & "  " & l.PType & " " & l.BillType & "  " & l.Bilno,
                         l.SampleDate.ToString("dd/MM/yyyy hh:mm tt", Globalization.CultureInfo.InvariantCulture) & "  " & l.DocName & "  " & l.ServiceNo}) & vbLf & vbLf
