@@ -210,6 +210,7 @@ Public Class LP_LPLabSampleCollection
         Catch ex As Exception
             Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFn.RunScript(Me, "ShowError('Warning','Error on loading results ');", True)
         End Try
     End Sub
     Private Sub DrawTest(ByVal DtData As DataTable, Optional ByVal DtSub As DataTable = Nothing)
@@ -263,6 +264,7 @@ Public Class LP_LPLabSampleCollection
 
         Dim Enablevalue As Boolean = False
         tblTests.Controls.Add(trHead)
+        Me.ViewState("HeaderTable") = Nothing
 
         If Not IsNothing(DtData) AndAlso DtData.Rows.Count > 0 Then
             Dim DV As New DataView(DtData)
@@ -299,7 +301,7 @@ Public Class LP_LPLabSampleCollection
                     Tcell.ColumnSpan = "9"
 
                     Tcell.Text = "<div style='float:left;'> <b>Patient ID </b>" & DTHeder.Rows(i).Item("PT_NO") & " -  " &
-                             "</div>" & "<div style='margin-left: 5px;max-width:150px;overflow:hidden;text-overflow:ellipsis;float:left;' title='" + DTHeder.Rows(i).Item("PTC_NAME").ToString() + "'>" + DTHeder.Rows(i).Item("PTC_NAME").ToString() + "</div>"
+                             "</div>" & "<div style='margin-left: 5px;max-width:150px;overflow:hidden;text-overflow:ellipsis;float:left;' title='" + HttpUtility.HtmlEncode(DTHeder.Rows(i).Item("PTC_NAME").ToString()) + "'>" + HttpUtility.HtmlEncode(DTHeder.Rows(i).Item("PTC_NAME").ToString()) + "</div>"
                     tbrow.Controls.Add(Tcell)
 
                     tblTests.Controls.Add(tbrow)
@@ -580,6 +582,7 @@ Public Class LP_LPLabSampleCollection
 
         Catch ex As Exception
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
+            _genFn.RunScript(Me, "ShowError('Error','Failed to Generate Sample Number.')", False)
         End Try
     End Sub
     Public Function TrimData(ByVal Val As Object) As String

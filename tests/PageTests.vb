@@ -84,7 +84,7 @@ Public Class PageTests
 
     <Fact>
     Public Sub Job4_TickRequests_ListsTheirTestsAndUndispatchedSamples()
-        Dim a = NewRequest(rh, ho), b = NewRequest(rh, ho, "Second Patient")
+        Dim a = NewRequest(rh, ho), b = NewRequest(rh, ho, "Second <i>Patient</i>")
         Assert.True(New LabPortalBLL().GenerateMutliSampleNumber(a.Lines(4)))
         Assert.True(New LabPortalBLL().GenerateMutliSampleNumber(b.Lines(4)))
         Sql("UPDATE sample_collection SET smc_dispatched = now() WHERE pr_slno = @p0", b.PrSlno)
@@ -94,6 +94,8 @@ Public Class PageTests
         For Each expected In {"Patient ID </b>" & a.PtNo, "Patient ID </b>" & b.PtNo, "title=""Blood""", "title=""Urine""", "title=""Complete Blood Count""", "title=""WBC Count""", "2H", "30M"}
             Assert.Contains(expected, tests)
         Next
+        Assert.Contains("title='Second &lt;i&gt;Patient&lt;/i&gt;'>Second &lt;i&gt;Patient&lt;/i&gt;</div>", tests)
+        Assert.DoesNotContain("<i>Patient</i>", site.Html)
         Assert.Equal(8, Regex.Matches(tests, "name=""[^""]*ChkGenSlno_\d+""").Count)
         Assert.Contains("id='txtsampleNo_0' value='" & SampleNumber(a.PrSlno, 4) & "'", site.Html)
         Assert.DoesNotContain("txtsampleNo_1", site.Html)
