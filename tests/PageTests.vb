@@ -91,10 +91,10 @@ Public Class PageTests
         SignedIn()
         Tick(site.RequestBoxes.ToArray)
         Dim tests = site.Html.Substring(site.Html.IndexOf("tblRequestDetails"))
-        For Each expected In {"Patient ID </b>" & a.PtNo, "Patient ID </b>" & b.PtNo, "title=""Blood""", "title=""Urine""", "title=""Complete Blood Count""", "title=""WBC Count""", "2H", "30M"}
+        For Each expected In {"Patient ID </b>" & a.PtNo, "Patient ID </b>" & b.PtNo, "title=""Blood""", "title=""Urine""", "title=""Complete Blood Count""", "title=""WBC Count""", "2H", "30M",
+                                 "title='Second &lt;i&gt;Patient&lt;/i&gt;'>Second &lt;i&gt;Patient&lt;/i&gt;</div>"}
             Assert.Contains(expected, tests)
         Next
-        Assert.Contains("title='Second &lt;i&gt;Patient&lt;/i&gt;'>Second &lt;i&gt;Patient&lt;/i&gt;</div>", tests)
         Assert.DoesNotContain("<i>Patient</i>", site.Html)
         Assert.Equal(8, Regex.Matches(tests, "name=""[^""]*ChkGenSlno_\d+""").Count)
         Assert.Contains("id='txtsampleNo_0' value='" & SampleNumber(a.PrSlno, 4) & "'", site.Html)
