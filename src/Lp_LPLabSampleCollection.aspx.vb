@@ -308,7 +308,7 @@ Public Class LP_LPLabSampleCollection
 
                     Dim DTDetail As New DataTable
                     Dim colIndex As Int32 = 0
-                    Dim ourceIndex As Integer = 0
+                    Dim sourceIndex As Integer = 0
                     Dim DrTest As New ArrayList
                     DrTest.Clear()
 
@@ -529,8 +529,8 @@ Public Class LP_LPLabSampleCollection
         Try
             If ValidatePage() Then
                 Dim smclist As New List(Of SampleCollectionDto)
-                Dim tbmainincome As New Table
-                tbmainincome = plhtests.FindControl("tblRequestDetails")
+                Dim tblRequestDetails As New Table
+                tblRequestDetails = plhtests.FindControl("tblRequestDetails")
                 Dim dtPtDetl As DataTable = ViewState("HeaderTable")
 
                 If IsNothing(dtPtDetl) Then
@@ -541,20 +541,20 @@ Public Class LP_LPLabSampleCollection
                 For slno As Integer = 1 To count - 1
                     Dim smc As New SampleCollectionDto
                     Dim chk As New HtmlInputCheckBox
-                    chk = CType(tbmainincome.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
+                    chk = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
                     If (chk.Checked) Then
 
-                        smc.BillSlno = CType(tbmainincome.FindControl("hidpr_slno_" & slno), HtmlInputHidden).Value
-                        smc.MainPdCode = CType(tbmainincome.FindControl("hidMainpdcode_" & slno), HtmlInputHidden).Value
-                        smc.SubPdCode = CType(tbmainincome.FindControl("hidsubpdcode_" & slno), HtmlInputHidden).Value
+                        smc.BillSlno = CType(tblRequestDetails.FindControl("hidpr_slno_" & slno), HtmlInputHidden).Value
+                        smc.MainPdCode = CType(tblRequestDetails.FindControl("hidMainpdcode_" & slno), HtmlInputHidden).Value
+                        smc.SubPdCode = CType(tblRequestDetails.FindControl("hidsubpdcode_" & slno), HtmlInputHidden).Value
                         smc.UserCode = Session("UserCode").ToString.Trim
                         smc.MultiHospitalCode = Session("HoCode").ToString.Trim
-                        smc.OriginalOuCode = CType(tbmainincome.FindControl("hidOuCode_" & slno), HtmlInputHidden).Value
-                        smc.BillCnt = CType(tbmainincome.FindControl("hidbmccount_" & slno), HtmlInputHidden).Value
+                        smc.OriginalOuCode = CType(tblRequestDetails.FindControl("hidOuCode_" & slno), HtmlInputHidden).Value
+                        smc.BillCnt = CType(tblRequestDetails.FindControl("hidbmccount_" & slno), HtmlInputHidden).Value
                         smc.Marked = "Y"
                         smc.OutsideTest = "N"
                         smc.OutsideTestRemarks = ""
-                        smc.DestinationOutlet = CType(tbmainincome.FindControl("hidLocation_" & slno), HtmlInputHidden).Value.Trim
+                        smc.DestinationOutlet = CType(tblRequestDetails.FindControl("hidLocation_" & slno), HtmlInputHidden).Value.Trim
                         smc.UserDomainName = Environment.UserDomainName
                         smc.MachineName = _genFn.GetClientIPAddress()
                         smc.AppName = "LR"
@@ -596,8 +596,8 @@ Public Class LP_LPLabSampleCollection
     End Function
     Private Function ValidatePage() As Boolean
         Dim DrColl As New ArrayList
-        Dim tbmainincome As New Table
-        tbmainincome = plhtests.FindControl("tblRequestDetails")
+        Dim tblRequestDetails As New Table
+        tblRequestDetails = plhtests.FindControl("tblRequestDetails")
 
         Dim dtPtDetl As DataTable = ViewState("HeaderTable")
 
@@ -608,7 +608,7 @@ Public Class LP_LPLabSampleCollection
         Dim count As Double = Val(ViewState("TotalCount"))
         For slno As Integer = 1 To count - 1
             Dim chk As New HtmlInputCheckBox
-            chk = CType(tbmainincome.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
+            chk = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
             If Not chk.Checked Then
                 DrColl.Add(1)
             End If
@@ -634,9 +634,9 @@ Public Class LP_LPLabSampleCollection
         Else
             lboutlet = HttpContext.Current.Session("LbCode").ToString
         End If
-        Dim vobjLabxv As Object = New LabResultBLL().GetLabParameter(HttpContext.Current.Session("HoCode"), lboutlet)
+        Dim vobjLabParameter As Object = New LabResultBLL().GetLabParameter(HttpContext.Current.Session("HoCode"), lboutlet)
 
-        strLabGrouping = vobjLabxv.GroupwiseView
+        strLabGrouping = vobjLabParameter.GroupwiseView
 
         Flag = System.Configuration.ConfigurationManager.AppSettings("LabResultBarcodeBasedonSample")
         If IsNothing(Flag) Then
