@@ -101,9 +101,7 @@ Public Class LP_LPLabSampleCollection
 
                 txtID.Value = PatNumber
             End If
-            Dim dtList As New DataTable
-            dtList = New DataTable
-            dtList = New LabPortalBLL().GetPendingProcedureRequestsForSampleGeneration(Session("LPRHCode"), Session("HoCode"), FromD, ToD, PatNumber.Replace("'", "''"), txtPatName.Value.Replace("'", "''"), txtmobileno.Value.Replace("'", "''"), txtrefclinicmrnno.Value.Replace("'", "''"))
+            Dim dtList As DataTable = New LabPortalBLL().GetPendingProcedureRequestsForSampleGeneration(Session("LPRHCode"), Session("HoCode"), FromD, ToD, PatNumber.Replace("'", "''"), txtPatName.Value.Replace("'", "''"), txtmobileno.Value.Replace("'", "''"), txtrefclinicmrnno.Value.Replace("'", "''"))
             Dim dtpatList As New DataTable()
             If dtList.Rows.Count > 0 Then
 
@@ -169,7 +167,7 @@ Public Class LP_LPLabSampleCollection
         Dim RequestBLL As New LabPortalBLL
         Try
             _genFn.CheckSession()
-            Dim dtBillDetl As New DataTable
+            Dim dtBillDetl As DataTable
             Dim drPtrdt As DataRow = Nothing
             Dim chkforEmergency As String = "N"
             Dim dtPrAdd As New DataTable
@@ -208,7 +206,6 @@ Public Class LP_LPLabSampleCollection
             slno = 0
             ctr = 0
         Catch ex As Exception
-            Dim _genFn As New GenFunction
             _genFn.AddToLogFile("Method : " + System.Reflection.MethodBase.GetCurrentMethod().Name + " , Exception: " + ex.Message + " Exception Path : " + HttpContext.Current.Request.RawUrl, ex, "", "")
             _genFn.RunScript(Me, "ShowError('Warning','Error on loading results ');", True)
         End Try
@@ -306,7 +303,7 @@ Public Class LP_LPLabSampleCollection
 
                     tblTests.Controls.Add(tbrow)
 
-                    Dim DTDetail As New DataTable
+                    Dim DTDetail As DataTable
                     Dim colIndex As Int32 = 0
                     Dim sourceIndex As Integer = 0
                     Dim DrTest As New ArrayList
@@ -529,8 +526,7 @@ Public Class LP_LPLabSampleCollection
         Try
             If ValidatePage() Then
                 Dim smclist As New List(Of SampleCollectionDto)
-                Dim tblRequestDetails As New Table
-                tblRequestDetails = plhtests.FindControl("tblRequestDetails")
+                Dim tblRequestDetails As Table = plhtests.FindControl("tblRequestDetails")
                 Dim dtPtDetl As DataTable = ViewState("HeaderTable")
 
                 If IsNothing(dtPtDetl) Then
@@ -540,8 +536,7 @@ Public Class LP_LPLabSampleCollection
                 Dim count As Double = Val(ViewState("TotalCount"))
                 For slno As Integer = 1 To count - 1
                     Dim smc As New SampleCollectionDto
-                    Dim chk As New HtmlInputCheckBox
-                    chk = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
+                    Dim chk As HtmlInputCheckBox = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
                     If (chk.Checked) Then
 
                         smc.BillSlno = CType(tblRequestDetails.FindControl("hidpr_slno_" & slno), HtmlInputHidden).Value
@@ -596,8 +591,7 @@ Public Class LP_LPLabSampleCollection
     End Function
     Private Function ValidatePage() As Boolean
         Dim DrColl As New ArrayList
-        Dim tblRequestDetails As New Table
-        tblRequestDetails = plhtests.FindControl("tblRequestDetails")
+        Dim tblRequestDetails As Table = plhtests.FindControl("tblRequestDetails")
 
         Dim dtPtDetl As DataTable = ViewState("HeaderTable")
 
@@ -607,8 +601,7 @@ Public Class LP_LPLabSampleCollection
         End If
         Dim count As Double = Val(ViewState("TotalCount"))
         For slno As Integer = 1 To count - 1
-            Dim chk As New HtmlInputCheckBox
-            chk = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
+            Dim chk As HtmlInputCheckBox = CType(tblRequestDetails.FindControl("ChkGenSlno_" & slno), HtmlInputCheckBox)
             If Not chk.Checked Then
                 DrColl.Add(1)
             End If
@@ -644,7 +637,7 @@ Public Class LP_LPLabSampleCollection
         End If
         Dim dtBarcode As New List(Of SampleCollectionPrintDto)
         If Flag = 0 Then
-            Dim dtData As New DataTable
+            Dim dtData As DataTable
             Dim Prslno = (From dict In SubData Where dict.ContainsKey("BmcSl") Select dict("BmcSl")).Distinct().ToList()
 
             dtData = lpBLL.GetSampleDetails(Prslno(0).ToString)
@@ -744,8 +737,7 @@ Public Class LP_LPLabSampleCollection
 
                 Next
             End If
-            Dim strbarcode As String = ""
-            strbarcode = lpBLL.SaveBarCodeData(dtBarcode)
+            Dim strbarcode As String = lpBLL.SaveBarCodeData(dtBarcode)
             If strbarcode.Trim.Length > 0 Then
                 MsgValue = strbarcode.Trim
             Else
@@ -754,8 +746,7 @@ Public Class LP_LPLabSampleCollection
         Else
             Dim Prslno = (From dict In SubData Where dict.ContainsKey("BmcSl") Select dict("BmcSl")).Distinct().ToList()
 
-            Dim dtData As New DataTable
-            dtData = lpBLL.GetSampleDetails(Prslno(0).ToString)
+            Dim dtData As DataTable = lpBLL.GetSampleDetails(Prslno(0).ToString)
             If dtData.Rows.Count > 0 Then
                 Dim dv As New DataView(dtData)
 
@@ -861,8 +852,7 @@ Public Class LP_LPLabSampleCollection
 
             End If
 
-            Dim strbarcode As String = ""
-            strbarcode = lpBLL.SaveBarCodeData(dtBarcode)
+            Dim strbarcode As String = lpBLL.SaveBarCodeData(dtBarcode)
             If strbarcode.Trim.Length > 0 Then
                 MsgValue = strbarcode.Trim
             Else
